@@ -265,6 +265,7 @@ Partial Class sloi1
         Me.SettlementGrid.Location = New System.Drawing.Point(9, 15)
         Me.SettlementGrid.Name = "SettlementGrid"
         Me.SettlementGrid.OcxState = CType(resources.GetObject("ms1.OcxState"), System.Windows.Forms.AxHost.State)
+        Me.SettlementGrid.FormatString = "№|Глубина|Psl|Esl(10)|Esl(20)|Esl(30)"
         Me.SettlementGrid.Size = New System.Drawing.Size(724, 289)
         Me.SettlementGrid.TabIndex = 1
         '
@@ -298,6 +299,7 @@ Partial Class sloi1
         '
         'MainMenu1
         '
+        Me.MainMenu1.Dock = System.Windows.Forms.DockStyle.None
         Me.MainMenu1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpMenuItem})
         Me.MainMenu1.Location = New System.Drawing.Point(0, 0)
         Me.MainMenu1.Name = "MainMenu1"
@@ -316,6 +318,7 @@ Partial Class sloi1
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.ClientSize = New System.Drawing.Size(762, 459)
+        Me.Controls.Add(Me.MainMenu1)
         Me.Controls.Add(Me.Frame2)
         Me.Controls.Add(Me.Check1)
         Me.Controls.Add(Me.Command10)
@@ -325,7 +328,6 @@ Partial Class sloi1
         Me.Controls.Add(Me.Frame1)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
-        Me.Controls.Add(Me.MainMenu1)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
         Me.ForeColor = System.Drawing.Color.White
