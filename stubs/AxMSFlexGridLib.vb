@@ -4,7 +4,7 @@
 Imports System.Drawing
 Imports System.Windows.Forms
 
-Namespace AxMSFlexGridLib
+Namespace Global.AxMSFlexGridLib
 
     Public Class AxMSFlexGrid
         Inherits System.Windows.Forms.Control

@@ -1,6 +1,6 @@
 ' Stand-in for the VB6 compatibility library (Microsoft.VisualBasic.Compatibility), which is not
 ' to be had here: only the members that the updater and the soil table call.
-Namespace Microsoft.VisualBasic.Compatibility.VB6
+Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
 
     ''' <summary>A list box of the names of the files in Path that match Pattern.</summary>
     Public Class FileListBox

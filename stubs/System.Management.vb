@@ -1,7 +1,7 @@
 ' Stand-in for WMI (System.Management), whose Mono build throws NotImplementedException: answers
 ' the processorId of Win32_processor from this machine's /proc/cpuinfo, as the CPUID feature
 ' flags (EDX) and signature (EAX) of leaf 1, in hexadecimal.
-Namespace System.Management
+Namespace Global.System.Management
 
     Public Class SelectQuery
         Public ReadOnly ClassName As String
