@@ -53,11 +53,7 @@ Namespace Global.AxMSFlexGridLib
             End Get
             Set(ByVal value As Integer)
                 Do While m_Text.Count < value
-                    Dim cells(m_Cols - 1) As String
-                    For c As Integer = 0 To m_Cols - 1
-                        cells(c) = ""
-                    Next
-                    m_Text.Add(cells)
+                    m_Text.Add(New String(m_Cols - 1) {})
                     m_BackColor.Add(New Color(m_Cols - 1) {})
                 Loop
                 Do While m_Text.Count > value
@@ -93,7 +89,7 @@ Namespace Global.AxMSFlexGridLib
         ''' <summary>The current cell's text.</summary>
         Public Overrides Property Text As String
             Get
-                Return m_Text(m_Row)(m_Col)
+                Return If(m_Text(m_Row)(m_Col), "")
             End Get
             Set(ByVal value As String)
                 m_Text(m_Row)(m_Col) = value
