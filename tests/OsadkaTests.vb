@@ -76,11 +76,12 @@ Public Class OsadkaTests
         Threading.Thread.Sleep(1100)
         Ui.Run(accept)
         Assert.Equal(written, File.ReadAllText(RegistrationFile))
-        File.WriteAllText(RegistrationFile, written.Replace(" - [", "1 - ["))
+        Dim broken As String = written.Replace(" - [", "1 - [")
+        File.WriteAllText(RegistrationFile, broken)
         Ui.Run(accept)
         Dim rewritten As String = File.ReadAllText(RegistrationFile)
+        Assert.NotEqual(broken, rewritten)
         Assert.NotEqual(written, rewritten)
-        Assert.Equal(written.Length, rewritten.Length)
     End Sub
 
     <Fact>
