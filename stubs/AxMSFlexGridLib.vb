@@ -16,7 +16,6 @@ Namespace Global.AxMSFlexGridLib
         Private m_Cols As Integer = 2
         Private m_Row As Integer = 1
         Private m_Col As Integer = 1
-        Private m_Offset As Integer = 0
         Private ReadOnly m_ScrollBar As New VScrollBar
 
         Public Event DblClick As EventHandler
@@ -24,7 +23,7 @@ Namespace Global.AxMSFlexGridLib
         Public Sub New()
             SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw, True)
             m_ScrollBar.Dock = DockStyle.Right
-            AddHandler m_ScrollBar.ValueChanged, Sub() Me.Scrolled()
+            AddHandler m_ScrollBar.ValueChanged, Sub() Invalidate()
             Controls.Add(m_ScrollBar)
             Rows = 2
         End Sub
@@ -114,27 +113,22 @@ Namespace Global.AxMSFlexGridLib
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
         End Sub
 
-        Private Sub Scrolled()
-            m_Offset = m_ScrollBar.Value
-            Invalidate()
-        End Sub
-
         Private ReadOnly Property ColWidth As Integer
             Get
                 Return (ClientSize.Width - m_ScrollBar.Width) \ m_Cols
             End Get
         End Property
 
-        ' Row 0 stays at the top; the data rows below it scroll by m_Offset rows.
+        ' Row 0 stays at the top; the data rows below it scroll by the scroll bar's value in rows.
         Private Function RowTop(ByVal r As Integer) As Integer
             If r = 0 Then Return 0
-            Return (r - m_Offset) * RowHeight
+            Return (r - m_ScrollBar.Value) * RowHeight
         End Function
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             e.Graphics.Clear(SystemColors.AppWorkspace)
             For r As Integer = 0 To Rows - 1
-                If r = 0 Or (r > m_Offset And RowTop(r) < ClientSize.Height) Then
+                If r = 0 Or (r > m_ScrollBar.Value And RowTop(r) < ClientSize.Height) Then
                     For c As Integer = 0 To m_Cols - 1
                         Dim cell As New Rectangle(c * ColWidth, RowTop(r), ColWidth, RowHeight)
                         Dim back As Color = m_BackColor(r)(c)
@@ -152,7 +146,7 @@ Namespace Global.AxMSFlexGridLib
 
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             MyBase.OnMouseDown(e)
-            Dim r As Integer = If(e.Y < RowHeight, 0, e.Y \ RowHeight + m_Offset)
+            Dim r As Integer = If(e.Y < RowHeight, 0, e.Y \ RowHeight + m_ScrollBar.Value)
             Dim c As Integer = e.X \ ColWidth
             If r >= 1 And r < Rows And c >= 1 And c < m_Cols Then
                 m_Row = r

@@ -12,7 +12,7 @@ Namespace Global.System.Management
     End Class
 
     Public Class ManagementObject
-        Private ReadOnly m_Properties As New Collections.Generic.Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+        Private ReadOnly m_Properties As Collections.Generic.Dictionary(Of String, Object)
 
         Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
             Get
