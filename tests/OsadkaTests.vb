@@ -178,6 +178,9 @@ Public Class OsadkaTests
                    Assert.Equal("-", Cell(table, 1, 2))
                    Assert.Equal({"Просадка", "Просадка"}, Edit(table, 1, 2, "-5", "OK"))
                    Assert.Equal("-", Cell(table, 1, 2))
+                   Edit(table, 1, 2, "5")
+                   Edit(table, 1, 2, "")
+                   Assert.Equal("5.0", Cell(table, 1, 2))
                End Sub)
     End Sub
 

@@ -23,7 +23,14 @@ Public Class UpdaterTests
         Dim info As New ProcessStartInfo("mono", "obnov_2005_3.exe " & argument) With {.WorkingDirectory = install, .UseShellExecute = False}
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         Using updating As Process = Process.Start(info)
-            Assert.True(updating.WaitForExit(30000), "the updater doesn't end")
+            ' A user answers its message boxes with OK or Yes.
+            Dim answering As Date = Now.AddSeconds(30)
+            While Not updating.WaitForExit(500) AndAlso Now < answering
+                Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ^(OK|Yes)$ key --window %1 space") With {.UseShellExecute = False}).WaitForExit()
+            End While
+            Dim ended As Boolean = updating.HasExited
+            If Not ended Then updating.Kill()
+            Assert.True(ended, "the updater doesn't end")
         End Using
     End Sub
 
@@ -75,6 +82,23 @@ Public Class UpdaterTests
         Assert.Equal(File.ReadAllBytes(Path.Combine(built, "obnov_2005_3.exe")), File.ReadAllBytes(Path.Combine(install, "obnov_2005_3.exe")))
         Assert.Empty(Directory.GetFiles(updates))
         Assert.Empty(Directory.GetFiles(Path.Combine(install, "old_$$$_system_zenmetro_no_delete")))
+        Assert.Equal(1, StartedPrograms())
+    End Sub
+
+    <Fact>
+    Public Sub NewRestoresTheBackedUpFilesWhenACopyFails()
+        Directory.CreateDirectory(Server)
+        File.Copy(Path.Combine(built, "Osadka.exe"), Path.Combine(install, "Osadka.exe"), True)
+        File.WriteAllText(Path.Combine(install, "grunt.dat"), "old")
+        File.WriteAllText(Path.Combine(updates, "Osadka.xxx"), "new")
+        File.WriteAllText(Path.Combine(updates, "grunt.dat"), "new")
+        File.WriteAllText(Path.Combine(updates, "zz.dat"), "new")
+        ' zz.dat can neither be backed up nor replaced where a folder stands (Mono would copy into
+        ' the folder, so it holds one of the same name).
+        Directory.CreateDirectory(Path.Combine(install, "zz.dat", "zz.dat"))
+        Updater("newos")
+        Assert.Equal(File.ReadAllBytes(Path.Combine(built, "Osadka.exe")), File.ReadAllBytes(Path.Combine(install, "Osadka.exe")))
+        Assert.Equal("old", File.ReadAllText(Path.Combine(install, "grunt.dat")))
         Assert.Equal(1, StartedPrograms())
     End Sub
 

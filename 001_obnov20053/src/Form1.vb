@@ -78,9 +78,9 @@ L0:
 					End If
 					On Error GoTo L5
 					flag = False
-					FileCopy(shomedir + ss, shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
+					If Not flag2 Then FileCopy(shomedir + ss, shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
 					On Error GoTo L4
-					FileCopy(shomedir & "new\" + sz, shomedir + ss)
+					FileCopy(File1.Path & "\" + sz, shomedir + ss)
 					flag = True
 				End If
 5:
@@ -137,6 +137,7 @@ L0:
         End
 L1: 
 565:
+        On Error GoTo L5
         If Not flag Then Kill(shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
         flag2 = True
         File1.Path = shomedir & "old_$$$_system_zenmetro_no_delete"
@@ -206,7 +207,7 @@ L3:
 
         i = MsgBox("Ошибка при обновление данных !", MsgBoxStyle.Critical, "Обновление программы")
         
-        End
+        GoTo L1
 L4: 
 6:
         If Not flag2 Then Resume L3

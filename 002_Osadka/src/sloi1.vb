@@ -62,8 +62,8 @@ Friend Class sloi1
         ' Nothing is inserted when there is a single data row or the current row is the last one.
         If SettlementGrid.Rows = 2 Or SettlementGrid.Row = SettlementGrid.Rows - 1 Then Exit Sub
         SettlementGrid.Col = 0
-        ' The limit counts the header row too.
-        If SettlementGrid.Rows = 1000 Then
+        ' Row 0 is the header, so 1000 data rows fill 1001 grid rows.
+        If SettlementGrid.Rows > 1000 Then
             MsgBox("Не более 1000 строк !", MsgBoxStyle.Exclamation, "Таблица")
             Exit Sub
         End If
@@ -146,6 +146,8 @@ Friend Class sloi1
         Else
             zap = InputBox("Задайте новое значение начального просадочного давления.", "Просадка", SettlementGrid.Text)
         End If
+        ' Cancel gives an empty string, which leaves the cell as it is.
+        If zap = "" Then Exit Sub
 
         ' Val reads only a point as the decimal separator and stops at a comma, so "1,5" would
         ' become 1.
@@ -213,7 +215,8 @@ Friend Class sloi1
             Par = Val(SettlementGrid.Text)
 
             SettlementGrid.Col = 2
-            If Val(SettlementGrid.Text) <= 0 Then
+            ' A zero Psl, shown as "-", is accepted.
+            If Val(SettlementGrid.Text) <= 0 And SettlementGrid.Text <> "-" Then
                 Label2.Visible = True
                 Label2.Text = "Некорректное значение Рsl !"
                 SettlementGrid.CellBackColor = System.Drawing.Color.Red
