@@ -34,9 +34,9 @@ Friend Class Form1
 		Dim sz As Object
 		Dim ss As Object
 		Dim flag As Boolean
-		Dim flag2 As Boolean
+		Dim restoring As Boolean
 		flag = False
-		flag2 = False
+		restoring = False
 		
 		If VB.Right(VB.Command(), 2) = "sv" Then Label1.Text = "Обновление программы Zenmetro-Ростверк"
 		If VB.Right(VB.Command(), 2) = "bl" Then Label1.Text = "Обновление программы Zenmetro-ЖБК"
@@ -50,12 +50,11 @@ Friend Class Form1
 
 		File1.Path = shomedir & "new"
 		File1.Refresh()
-		On Error GoTo L5
+		On Error GoTo SkipError
 		MkDir(shomedir & "old_$$$_system_zenmetro_no_delete")
 		Kill(shomedir & "old_$$$_system_zenmetro_no_delete\*.*")
-L0: 
-585:
-		On Error GoTo L4
+CopyFiles: 
+		On Error GoTo UpdateError
 		
 		Pb1.Minimum = 0
 		If File1.Items.Count >= 1 Then
@@ -76,17 +75,16 @@ L0:
 					If VB.Right(sz, 3) = "xxx" Then
 						ss = VB.Left(sz, VB.Len(sz) - 3) & "exe"
 					End If
-					On Error GoTo L5
+					On Error GoTo SkipError
 					flag = False
-					If Not flag2 Then FileCopy(shomedir + ss, shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
-					On Error GoTo L4
+					If Not restoring Then FileCopy(shomedir + ss, shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
+					On Error GoTo UpdateError
 					FileCopy(File1.Path & "\" + sz, shomedir + ss)
 					flag = True
 				End If
-5:
 			Next 
 
-			If Not flag2 Then Kill(shomedir & "new\*.*")
+			If Not restoring Then Kill(shomedir & "new\*.*")
 			Kill(shomedir & "old_$$$_system_zenmetro_no_delete\*.*")
 			If VB.Right(VB.Command(), 2) = "sv" Then
 				Call Shell(shomedir & "svaya.exe", AppWinStyle.NormalFocus)
@@ -117,7 +115,7 @@ L0:
             End If
 		End If
 
-        If flag2 Then
+        If restoring Then
             flag = IsAdministrator()
             If flag = True Then
                 i = MsgBox("При обновлении программы возникла ошибка ! Удалить загруженное обновление ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Обновление программы")
@@ -135,11 +133,10 @@ L0:
             End If
         End If
         End
-L1: 
-565:
-        On Error GoTo L5
+Restore: 
+        On Error GoTo SkipError
         If Not flag Then Kill(shomedir & "old_$$$_system_zenmetro_no_delete\" + ss)
-        flag2 = True
+        restoring = True
         File1.Path = shomedir & "old_$$$_system_zenmetro_no_delete"
         File1.Refresh()
 
@@ -170,12 +167,10 @@ L1:
         If VB.Right(VB.Command(), 2) = "ld" Then
             Label1.Text = "Восстановление программы Zenmetro-Комбинатор нагрузок"
         End If
-        GoTo L0
-9:
+        GoTo CopyFiles
         Resume Next
-L3: 
-37329:
-        On Error GoTo L6
+CheckServer: 
+        On Error GoTo ServerUnreachable
         If VB.Right(VB.Command(), 2) = "sv" Then
             File1.Path = "\\fileserver.example\Обновление_программ_ZENMETRO\расчет_свайных_кустов_и_ростверков"
         End If
@@ -207,23 +202,19 @@ L3:
 
         i = MsgBox("Ошибка при обновление данных !", MsgBoxStyle.Critical, "Обновление программы")
         
-        GoTo L1
-L4: 
-6:
-        If Not flag2 Then Resume L3
-        If flag2 Then
+        GoTo Restore
+UpdateError: 
+        If Not restoring Then Resume CheckServer
+        If restoring Then
             i = MsgBox("Ошибка при восстановлении предыдущей версии программы !", MsgBoxStyle.Critical, "Обновление программы")
             End
         End If
-1:
         Resume Next
-L5: 
-55:
+SkipError: 
         Resume Next
-L6: 
-56:
+ServerUnreachable: 
         i = MsgBox("Ошибка при обновление данных ! Программа выполнит восстановление предыдущей версии программы.", MsgBoxStyle.Critical, "Обновление программы")
-        Resume L1
+        Resume Restore
 	End Sub
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		Timer1.Enabled = False
@@ -240,7 +231,7 @@ L6:
 		Dim s As Object
 		Dim sz As Object
 		Dim sj As Object
-		On Error GoTo L0
+		On Error GoTo Done
 		If VB.Right(VB.Command(), 2) = "sv" AndAlso FileDateTime("\\fileserver.example\Обновление_программ_ZENMETRO\расчет_свайных_кустов_и_ростверков\svaya.exe") <> FileDateTime(shomedir & "svaya.exe") Then
 			File1.Path = "\\fileserver.example\Обновление_программ_ZENMETRO\расчет_свайных_кустов_и_ростверков"
 			File1.Refresh()
@@ -313,8 +304,7 @@ L6:
                 FileCopy("\\fileserver.example\Обновление_программ_ZENMETRO\Комбинатор_нагрузок\" + ss, shomedir & "new\" + ss)
             Next
         End If
-L0: 
-6:
+Done: 
         End
 	End Sub
 End Class
