@@ -23,16 +23,25 @@ Public Class UpdaterTests
         Dim info As New ProcessStartInfo("mono", "obnov_2005_3.exe " & argument) With {.WorkingDirectory = install, .UseShellExecute = False}
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         Using updating As Process = Process.Start(info)
-            ' A user answers its message boxes with OK or Yes.
+            ' A user answers its message boxes with OK or Yes. xdotool matches names in any case, so
+            ' the soil table's "ok" button, left on the display by a test of Osadka, is passed over.
             Dim answering As Date = Now.AddSeconds(30)
             While Not updating.WaitForExit(500) AndAlso Now < answering
-                Process.Start(New ProcessStartInfo("xdotool", "search --onlyvisible --name ^(OK|Yes)$ key --window %1 space") With {.UseShellExecute = False}).WaitForExit()
+                For Each window As String In Xdotool("search --onlyvisible --name ^(OK|Yes)$").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+                    If {"OK", "Yes"}.Contains(Xdotool("getwindowname " & window).Trim()) Then Xdotool("key --window " & window & " space")
+                Next
             End While
             Dim ended As Boolean = updating.HasExited
             If Not ended Then updating.Kill()
             Assert.True(ended, "the updater doesn't end")
         End Using
     End Sub
+
+    Private Shared Function Xdotool(ByVal arguments As String) As String
+        Using running As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return running.StandardOutput.ReadToEnd()
+        End Using
+    End Function
 
     ''' <summary>The processes running the installed Osadka.exe, ended once counted.</summary>
     Private Function StartedPrograms() As Integer
