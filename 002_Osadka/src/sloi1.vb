@@ -11,7 +11,7 @@ Friend Class sloi1
     End Sub
 
     Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
-        Dim k_str As Short
+        Dim row As Short
         If Val(Text1.Text) < 1 Then
             MsgBox("Число строк в таблице >= 1 !", MsgBoxStyle.Critical, "Таблица")
             Exit Sub
@@ -26,9 +26,9 @@ Friend Class sloi1
         SettlementGrid.Rows = Val(Text1.Text) + 1
 
         SettlementGrid.Col = 0
-        For k_str = 1 To SettlementGrid.Rows - 1
-            SettlementGrid.Row = k_str
-            SettlementGrid.Text = Str(k_str)
+        For row = 1 To SettlementGrid.Rows - 1
+            SettlementGrid.Row = row
+            SettlementGrid.Text = Str(row)
         Next
 
         checking()
@@ -54,11 +54,11 @@ Friend Class sloi1
     End Sub
 
     Private Sub Image10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Image10.Click
-        Dim r_r As Short
-        Dim w_r As Short
-        Dim x_xr As Short
-        Dim yy_r As String
-        Dim zv_o As Short
+        Dim currentRow As Short
+        Dim row As Short
+        Dim col As Short
+        Dim cellText As String
+        Dim answer As Short
         ' Nothing is inserted when there is a single data row or the current row is the last one.
         If SettlementGrid.Rows = 2 Or SettlementGrid.Row = SettlementGrid.Rows - 1 Then Exit Sub
         SettlementGrid.Col = 0
@@ -67,65 +67,65 @@ Friend Class sloi1
             MsgBox("Не более 1000 строк !", MsgBoxStyle.Exclamation, "Таблица")
             Exit Sub
         End If
-        zv_o = MsgBox("Вставить строку ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Таблица")
-        If zv_o = MsgBoxResult.No Then Exit Sub
-        r_r = SettlementGrid.Row
+        answer = MsgBox("Вставить строку ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Таблица")
+        If answer = MsgBoxResult.No Then Exit Sub
+        currentRow = SettlementGrid.Row
         SettlementGrid.Rows = SettlementGrid.Rows + 1
         ' Rows are shifted down from the bottom so that no row is overwritten before it is copied.
         ' Column 0 is renumbered with the new row index.
-        For w_r = SettlementGrid.Rows - 1 To r_r + 1 Step -1
-            For x_xr = 0 To 5
-                SettlementGrid.Col = x_xr
-                SettlementGrid.Row = w_r - 1
-                yy_r = SettlementGrid.Text
-                SettlementGrid.Row = w_r
-                SettlementGrid.Text = yy_r
-                If x_xr = 0 Then
+        For row = SettlementGrid.Rows - 1 To currentRow + 1 Step -1
+            For col = 0 To 5
+                SettlementGrid.Col = col
+                SettlementGrid.Row = row - 1
+                cellText = SettlementGrid.Text
+                SettlementGrid.Row = row
+                SettlementGrid.Text = cellText
+                If col = 0 Then
                     SettlementGrid.Text = Str(SettlementGrid.Row)
                 End If
-            Next x_xr
-        Next w_r
+            Next col
+        Next row
 
         ' The inserted row keeps the values of the row shifted below it. Only the depth is
         ' cleared, so checking() flags it until a depth is entered.
-        SettlementGrid.Row = r_r
+        SettlementGrid.Row = currentRow
         SettlementGrid.Col = 1
         SettlementGrid.Text = ""
 
         checking()
 
-        Text1.Text = Str(Val(SettlementGrid.Rows - 1))
+        Text1.Text = Str(SettlementGrid.Rows - 1)
     End Sub
 
     Private Sub Label8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Label8.Click
-        Dim i_r As Short
-        Dim k_r As Short
-        Dim zv_ As Short
-        Dim yy_y As String
+        Dim row As Short
+        Dim col As Short
+        Dim answer As Short
+        Dim cellText As String
         ' At least one data row always remains.
         If SettlementGrid.Rows = 2 Or SettlementGrid.Rows = 1 Then Exit Sub
         SettlementGrid.Col = 0
 
-        zv_ = MsgBox("Удалить строку " & Str(SettlementGrid.Row) & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Удаление строки")
-        If zv_ = MsgBoxResult.No Then Exit Sub
+        answer = MsgBox("Удалить строку " & Str(SettlementGrid.Row) & " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Удаление строки")
+        If answer = MsgBoxResult.No Then Exit Sub
 
 
         ' Columns 1–5 move up one row over the current row, and the last row is then dropped.
-        For i_r = SettlementGrid.Row To SettlementGrid.Rows - 2
-            For k_r = 1 To 5
-                SettlementGrid.Col = k_r
-                SettlementGrid.Row = i_r + 1
-                yy_y = SettlementGrid.Text
-                SettlementGrid.Row = i_r
-                SettlementGrid.Text = yy_y
-            Next k_r
-        Next i_r
+        For row = SettlementGrid.Row To SettlementGrid.Rows - 2
+            For col = 1 To 5
+                SettlementGrid.Col = col
+                SettlementGrid.Row = row + 1
+                cellText = SettlementGrid.Text
+                SettlementGrid.Row = row
+                SettlementGrid.Text = cellText
+            Next col
+        Next row
 
         SettlementGrid.Rows = SettlementGrid.Rows - 1
         SettlementGrid.Col = 0
-        For i_r = 1 To SettlementGrid.Rows - 1
-            SettlementGrid.Row = i_r
-            SettlementGrid.Text = Str(i_r)
+        For row = 1 To SettlementGrid.Rows - 1
+            SettlementGrid.Row = row
+            SettlementGrid.Text = Str(row)
         Next
 
         Text1.Text = Str(SettlementGrid.Rows - 1)
@@ -189,30 +189,30 @@ Friend Class sloi1
     ''' the error keep their previous colour.
     ''' </summary>
     Private Sub checking()
-        Dim k_r As Short
-        Dim g_g As Short
+        Dim row As Short
+        Dim col As Short
         Dim Esl As Single
         Dim Esl2 As Single
         Dim Esl3 As Single
-        Dim Par As Single
+        Dim previousDepth As Single
         Dim Ps As Single
         Text2.Text = "0"
-        Par = 0
+        previousDepth = 0
         Ps = 0
-        For k_r = 1 To SettlementGrid.Rows - 1
-            SettlementGrid.Row = k_r
+        For row = 1 To SettlementGrid.Rows - 1
+            SettlementGrid.Row = row
 
             SettlementGrid.Col = 1
-            ' Par starts at 0, so the first depth must be above 0 and each depth strictly greater
-            ' than the one above it.
-            If Val(SettlementGrid.Text) <= Par Then
+            ' previousDepth starts at 0, so the first depth must be above 0 and each depth strictly
+            ' greater than the one above it.
+            If Val(SettlementGrid.Text) <= previousDepth Then
                 Label2.Visible = True
                 Label2.Text = "Значения глубины по возрастанию !"
                 SettlementGrid.CellBackColor = System.Drawing.Color.Red
                 Exit Sub
             End If
             SettlementGrid.CellBackColor = System.Drawing.Color.White
-            Par = Val(SettlementGrid.Text)
+            previousDepth = Val(SettlementGrid.Text)
 
             SettlementGrid.Col = 2
             ' A zero Psl, shown as "-", is accepted.
@@ -225,11 +225,11 @@ Friend Class sloi1
             Ps = Val(SettlementGrid.Text)
             SettlementGrid.CellBackColor = System.Drawing.Color.White
 
-            For g_g = 3 To 5
-                SettlementGrid.Col = g_g
-                If g_g = 3 Then Esl = Val(SettlementGrid.Text)
-                If g_g = 4 Then Esl2 = Val(SettlementGrid.Text)
-                If g_g = 5 Then Esl3 = Val(SettlementGrid.Text)
+            For col = 3 To 5
+                SettlementGrid.Col = col
+                If col = 3 Then Esl = Val(SettlementGrid.Text)
+                If col = 4 Then Esl2 = Val(SettlementGrid.Text)
+                If col = 5 Then Esl3 = Val(SettlementGrid.Text)
 
                 ' All three coefficients must lie strictly between 0 and 1.
                 If Val(SettlementGrid.Text) <= 0 Or Val(SettlementGrid.Text) >= 1 Then
@@ -242,37 +242,37 @@ Friend Class sloi1
 
                 ' Each coefficient needs at least 0.01 when Psl is below its pressure step (10,
                 ' 20, 30), e.g. Psl = 15 requires Esl(20) and Esl(30) ≥ 0.01.
-                If g_g = 3 And Ps < 10 And Val(SettlementGrid.Text) < 0.01 Then
+                If col = 3 And Ps < 10 And Val(SettlementGrid.Text) < 0.01 Then
                     Label2.Text = "При Psl<10 Esl(10) должно быть >=0.01 !"
                     Label2.Visible = True
                     SettlementGrid.CellBackColor = System.Drawing.Color.Red
                     Exit Sub
                 End If
 
-                If g_g = 4 And Ps < 20 And Val(SettlementGrid.Text) < 0.01 Then
+                If col = 4 And Ps < 20 And Val(SettlementGrid.Text) < 0.01 Then
                     Label2.Text = "При Psl<20 Esl(20) должно быть >=0.01 !"
                     Label2.Visible = True
                     SettlementGrid.CellBackColor = System.Drawing.Color.Red
                     Exit Sub
                 End If
 
-                If g_g = 5 And Ps < 30 And Val(SettlementGrid.Text) < 0.01 Then
+                If col = 5 And Ps < 30 And Val(SettlementGrid.Text) < 0.01 Then
                     Label2.Text = "При Psl<30 Esl(30) должно быть >=0.01 !"
                     Label2.Visible = True
                     SettlementGrid.CellBackColor = System.Drawing.Color.Red
                     Exit Sub
                 End If
 
-                ' Esl was read at g_g = 3 of the same row, so this compares within one row:
+                ' Esl was read at col = 3 of the same row, so this compares within one row:
                 ' Esl(10) ≤ Esl(20) ≤ Esl(30).
-                If Esl2 < Esl And g_g = 4 Then
+                If Esl2 < Esl And col = 4 Then
                     Label2.Text = "Не выполняется Esl(10) <= Esl(20) !"
                     Label2.Visible = True
                     SettlementGrid.CellBackColor = System.Drawing.Color.Red
                     Exit Sub
                 End If
 
-                If Esl3 < Esl2 And g_g = 5 Then
+                If Esl3 < Esl2 And col = 5 Then
                     Label2.Text = "Не выполняется Esl(20) <= Esl(30) !"
                     Label2.Visible = True
                     SettlementGrid.CellBackColor = System.Drawing.Color.Red
